@@ -17,7 +17,7 @@ Public Class clsCreateIniFile
     '***************************************************************************************************
     'INIファイルの読込/書込（WinAPI:GetPrivateProfileString,WritePrivateProfileString）
 
-    Private Common As New clsComParameter
+    Private Common As New GribCmd.clsComParameter
 
     ''' <summary>
     ''' Section for the password and folder keys. The "Data" section below holds the area, check,

@@ -11,9 +11,9 @@ using InsLocker;
 
 
 
-namespace GribCmd
+namespace InsLocker
 {
-    class clsSirialNumbers
+    public class clsSirialNumbers
     {
         /// ネットワークに接続しているコンピュータの MACアドレスを取得
         [DllImport("Iphlpapi.dll")]
