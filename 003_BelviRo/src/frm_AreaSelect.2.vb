@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class frm_AreaSelect
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         '******************************
         'フォルダダイアログ(RAPデータファイル用)
@@ -481,9 +481,10 @@ Partial Public Class frm_AreaSelect
 
                     'サブフォルダの取得
                     pRAP_FoldersCnt = 0
-                    clsRapFile.RAP_GetSubfolders(pSelectedPath, pRAP_Folders, pRAP_FoldersCnt)
+                    clsRapFile.GetSubfolders(pSelectedPath, pRAP_Folders, pRAP_FoldersCnt)
                     ' When no subfolders are reported, the selected folder alone is searched.
                     If pRAP_FoldersCnt = 0 Then
+                        ReDim pRAP_Folders(0)
                         pRAP_Folders(0) = pSelectedPath
                         pRAP_FoldersCnt = 1
                     End If
@@ -495,7 +496,7 @@ Partial Public Class frm_AreaSelect
                     ' the loop and was zeroed first.
                     For iLoop = 0 To pRAP_FoldersCnt - 1
 
-                        clsRapFile.RAP_GetAllFiles(pRAP_Folders(iLoop), pSubFileNameRAP, pRAP_Files, pRAP_FilesCnt)
+                        clsRapFile.GetAllFiles(pRAP_Folders(iLoop), pSubFileNameRAP, pRAP_Files, pRAP_FilesCnt)
                         Application.DoEvents()
                     Next
 

@@ -3,7 +3,7 @@ Partial Public Class frm_AreaSelect
 
     Private pSavePath As String
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim fdlgWsp As New FolderBrowserDialog
         fdlgWsp.Description = "SWTファイルの親フォルダを指定してください。"
         fdlgWsp.RootFolder = System.Environment.SpecialFolder.Desktop

@@ -9,7 +9,7 @@ Partial Public Class frm_AreaSelect
     ''' runs the time-series pass. All work runs on the UI thread, and DoEvents keeps the form and
     ''' the stop box responsive.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
 
         pSubFileName = txtSubFile.Text.Trim
 
@@ -493,7 +493,7 @@ Partial Public Class frm_AreaSelect
                     gOKINAWA_FLAG = 0
                     If stBuff.Substring(0, 1) = "O" Then gOKINAWA_FLAG = 1
 
-                    toolLblMsg1.Text = stBuff & " (" & JikeiretsuFilesCnt.ToString & ") 抽出中．．．．" & Get_File_Extension(pRAP_Files(i1))
+                    toolLblMsg1.Text = stBuff & " (" & JikeiretsuFilesCnt.ToString & ") 抽出中．．．．" & Get_File_GetExtension(pRAP_Files(i1))
                     Application.DoEvents()
 
                     strSaveFile = pSavePath + "\" + stBuff

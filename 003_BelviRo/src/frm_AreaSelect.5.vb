@@ -11,7 +11,7 @@ Partial Public Class frm_AreaSelect
     Private clsCommon As clsComParameter
 
     ' すべてのサブディレクトリから読込チェックボックス
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllArea.CheckedChanged
         If chkAllArea.Checked = True Then 'チェックが付けられた場合
 
             ' "*" stands for every subdirectory in place of a numeric bound. Unchecking the box
@@ -31,7 +31,7 @@ Partial Public Class frm_AreaSelect
         Application.DoEvents()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim WStr As String
         Dim aStartDay As String = ""
         Dim aEndDay As String = ""
@@ -79,7 +79,7 @@ Partial Public Class frm_AreaSelect
 
     End Sub
 
-    Private Sub cmbOutType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbOutType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOutType.SelectedIndexChanged
         ' Only index 2 shows the extra latitude and longitude inputs, and only index 1 shows the
         ' save-folder options.
         If cmbOutType.SelectedIndex = 0 Then
@@ -121,7 +121,7 @@ Partial Public Class frm_AreaSelect
         End If
     End Sub
 
-    Private Sub txtSubFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSubFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSubFile.SelectedIndexChanged
         ' ZENVALOR, SW2 and SW3 force the datum conversion on. CSV hides the conversion and clears the
         ' delete flag. Any other text leaves both as they were.
         If txtSubFile.Text.Trim() = "ZENVALOR" Then
@@ -223,7 +223,7 @@ Partial Public Class frm_AreaSelect
         End Try
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim cFlmIdoKeido As New frm_IdoKeido()
 
         ' The child dialog reads and writes these shared fields. They are copied back below only
@@ -262,7 +262,7 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     ' 開始日付の年の選択変更時
-    Private Sub cmbSt1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSt1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSt1.SelectedIndexChanged
         Try
             toolLblMsg1.Text = ""
             If clsCommon.IsDate(cmbSt1.Text, cmbSt2.Text, cmbSt3.Text) = False Then
@@ -286,7 +286,7 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     ' 開始日付の月の選択変更時
-    Private Sub cmbSt2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSt2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSt2.SelectedIndexChanged
         Try
             Dim i As Integer
 
@@ -312,7 +312,7 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     ' 開始日付の日の選択変更時
-    Private Sub cmbSt3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSt3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSt3.SelectedIndexChanged
         Try
             toolLblMsg1.Text = ""
             If clsCommon.IsDate(cmbSt1.Text, cmbSt2.Text, cmbSt3.Text) = False Then
@@ -328,7 +328,7 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     ' 終了日付の選択変更時
-    Private Sub cmbEd1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbEd1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbEd1.SelectedIndexChanged
         Try
             toolLblMsg1.Text = ""
             If clsCommon.IsDate(cmbEd1.Text, cmbEd2.Text, cmbEd3.Text) = False Then
@@ -344,7 +344,7 @@ Partial Public Class frm_AreaSelect
 
     End Sub
 
-    Private Sub chkStop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkStop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStop.CheckedChanged
         If chkStop.Checked = True Then
             lblMsg03.ForeColor = System.Drawing.Color.Red
             lblMsg03.Text = "抽出変換を中止します。"
@@ -362,7 +362,7 @@ Partial Public Class frm_AreaSelect
 
     End Sub
 
-    Private Sub chkSaveNoDir_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkSaveNoDir_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSaveNoDir.CheckedChanged
         ' Clearing the other boxes sets off their handlers, but those act only when a box becomes
         ' checked, so they do not loop. Leaving all three unchecked is allowed.
         If chkSaveNoDir.Checked Then

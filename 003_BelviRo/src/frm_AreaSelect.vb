@@ -40,9 +40,14 @@ Partial Public Class frm_AreaSelect
     Friend WithEvents chkSaveKeidoDir As System.Windows.Forms.CheckBox
     Friend WithEvents chkSaveIdoDir As System.Windows.Forms.CheckBox
 
-    Private IniFile As clsCreateIniFile
+    Private IniFile As New clsCreateIniFile
     Private pSelectedPath As String    'ルートパス
-    Private pSubFileName As String
+    Private pSubFileName As String = ""
+    Private pRAP_Files(0) As String
+    Private pRAP_FilesCnt As Integer
+    Private pRAP_Folders(0) As String
+    Private pRAP_FoldersCnt As Integer
+    Private pRtn As Integer
 
 
     'システムメニューの「閉じる」を無効にする
@@ -57,7 +62,7 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     '/// <summary>起動時の処理</summary>
-    Private Sub frm_AreaSelect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frm_AreaSelect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         Dim i As Integer
