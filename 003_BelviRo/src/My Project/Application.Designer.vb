@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     ' The start: My.Application (MyType WindowsForms) sets the globals that frm_main and
