@@ -2,6 +2,8 @@ Public Class frm_View
 
     Private pFile As String = ""
     Private pCsv As Boolean
+    '//「お試し版」で1月１日以外のときの戻り値
+    Friend Const DEMO_REFUSED As Integer = -100
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim ofdZENVALORFile As New OpenFileDialog
@@ -9,9 +11,16 @@ Public Class frm_View
             "SWTファイル(*.ZENVALOR;*.ZENVALOR)|*.zenvalor;*.zenvalor|SW2ファイル(*.SW2;*.SW2)|*.sw2;*.sw2|SW3ファイル(*.SW3;*.SW3)|*.sw3;*.sw3|CSVファイル(*.CSV;*.CSV)|*.csv;*.csv|すべてのファイル(*.*)|*.*"
         ofdZENVALORFile.Title = "開くファイルを選択してください"
         If ofdZENVALORFile.ShowDialog() = DialogResult.OK Then
-            If Load_File(ofdZENVALORFile.FileName.Trim()) < 0 Then
-                MessageBox.Show("ファイルが読み込めません。", "「データ表示」", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End If
+            Show_Error(Load_File(ofdZENVALORFile.FileName.Trim()))
+        End If
+    End Sub
+
+    '// 読めないとき、「お試し版」で1月１日以外のときのメッセージ
+    Private Sub Show_Error(ByVal aRtn As Integer)
+        If aRtn = DEMO_REFUSED Then
+            MessageBox.Show("「お試し版」のため１月１日以外は選択できません。", "「お試し版」", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf aRtn < 0 Then
+            MessageBox.Show("ファイルが読み込めません。", "「データ表示」", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
@@ -44,6 +53,12 @@ Public Class frm_View
         DataGridView1.Columns.Clear()
         lblDateTime.Text = ""
         If pRtn < 0 Then Return pRtn
+        '「お試し版」の場合は、1月１日のみ
+        If mocComParameter.gVersion_Demo = True And (RapFileControl.gRAP_DateTime.Substring(5, 2) <> "01" Or RapFileControl.gRAP_DateTime.Substring(8, 2) <> "01") Then
+            System.IO.File.Delete(RapFileControl.Get_UserPath() + "\ZENVALOR_Temp.BIN")
+            System.IO.File.Delete(RapFileControl.Get_UserPath() + "\ZENVALOR_Temp.CSV")
+            Return DEMO_REFUSED
+        End If
 
         lblDateTime.Text = RapFileControl.gRAP_DateTime
         DataGridView1.Columns.Add("Ido", "緯度＼経度")
@@ -66,9 +81,7 @@ Public Class frm_View
     End Function
 
     Private Sub cmbTime_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbTime.SelectionChangeCommitted
-        If Load_Hour(cmbTime.SelectedIndex) < 0 Then
-            MessageBox.Show("ファイルが読み込めません。", "「データ表示」", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+        Show_Error(Load_Hour(cmbTime.SelectedIndex))
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click

@@ -47,6 +47,18 @@ Public Class ViewTests
     End Sub
 
     <Fact>
+    Public Sub View_TrialRefusesOtherDayThan1January()
+        Dim pTemp As String = Path.Combine(RapFileControl.Get_UserPath(), "ZENVALOR_Temp.CSV")
+        mocComParameter.gVersion_Demo = True
+        Using f As New frm_View
+            Assert.Equal(frm_View.DEMO_REFUSED, f.Load_File(Temp("R2008102.ZENVALOR", Hour0.Replace("01/01", "01/02"))))
+            Assert.Equal(0, f.DataGridView1.ColumnCount)
+            Assert.Equal("", f.lblDateTime.Text)
+            Assert.False(File.Exists(pTemp))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RapInfo_ListsTwoFiles()
         Using f As New frm_RapInfo
             f.Show()
