@@ -42,9 +42,9 @@ namespace AMDHSPD
                 }
 
                 exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                // The file name must be at least four characters long, or Substring throws and the
-                // result is -1000. The trimmed prefix is not used later.
-                ws = exName.Substring(0, 4).Trim();
+                // The first four characters of the file name (fewer for a shorter name). The trimmed
+                // prefix is not used later.
+                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -134,10 +134,10 @@ namespace AMDHSPD
             #region
             try
             {
-                // Deletion runs even after a -1000 failure above, so a partly split source is
-                // still removed. The early -1 returns skip this step.
+                // Deletion runs only after a whole split. A -1000 failure above keeps the source,
+                // and the early -1 returns skip this step.
                 j = 0;
-                if (aTargetFile.Length > 0)
+                if (rtn == 0 && aTargetFile.Length > 0)
                 {
                     if (System.IO.File.Exists(aTargetFile))
                     {
@@ -185,7 +185,7 @@ namespace AMDHSPD
                 }
 
                 exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                ws = exName.Substring(0, 4).Trim();
+                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -263,11 +263,12 @@ namespace AMDHSPD
                 string ss = Ex.Message;
             }
             #region
-            // The source is deleted even after a -1000 failure. Only the early -1 returns keep it.
+            // The source is deleted only after a whole split. A -1000 failure and the early -1
+            // returns keep it.
             try
             {
                 j = 0;
-                if (aTargetFile.Length > 0)
+                if (rtn == 0 && aTargetFile.Length > 0)
                 {
                     if (System.IO.File.Exists(aTargetFile))
                     {
@@ -314,7 +315,7 @@ namespace AMDHSPD
                 }
 
                 exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                ws = exName.Substring(0, 4).Trim();
+                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -392,11 +393,12 @@ namespace AMDHSPD
                 string ss = Ex.Message;
             }
             #region
-            // The source is deleted even after a -1000 failure. Only the early -1 returns keep it.
+            // The source is deleted only after a whole split. A -1000 failure and the early -1
+            // returns keep it.
             try
             {
                 j = 0;
-                if (aTargetFile.Length > 0)
+                if (rtn == 0 && aTargetFile.Length > 0)
                 {
                     if (System.IO.File.Exists(aTargetFile))
                     {

@@ -126,21 +126,21 @@ namespace AMDHSPD
         public static void GetAllFiles(string folder, string searchPattern, ref string[] files, ref int aCnt)
         {
             string exname = ".BIN";
-            // A tag found at position 0 is ignored because the test is > 0. A pattern with no tag
-            // defaults to ".BIN". Mixed case such as "Csv" falls through to ".BIN".
-            if (searchPattern.IndexOf("bin") > 0 || searchPattern.IndexOf("BIN") > 0)
+            // The tag is found in any case and at any position. A pattern with no tag defaults to
+            // ".BIN".
+            if (searchPattern.IndexOf("BIN", StringComparison.OrdinalIgnoreCase) >= 0)
             {
                 exname = ".BIN";
             }
-            else if (searchPattern.IndexOf("rap") > 0 || searchPattern.IndexOf("RAP") > 0)
+            else if (searchPattern.IndexOf("RAP", StringComparison.OrdinalIgnoreCase) >= 0)
             {
                 exname = ".RAP";
             }
-            else if (searchPattern.IndexOf("csv") > 0 || searchPattern.IndexOf("CSV") > 0)
+            else if (searchPattern.IndexOf("CSV", StringComparison.OrdinalIgnoreCase) >= 0)
             {
                 exname = ".CSV";
             }
-            else if (searchPattern.IndexOf("zip") > 0 || searchPattern.IndexOf("ZIP") > 0)
+            else if (searchPattern.IndexOf("ZIP", StringComparison.OrdinalIgnoreCase) >= 0)
             {
                 exname = ".ZIP";
             }
@@ -155,9 +155,9 @@ namespace AMDHSPD
             for (int i = 0; i < allFiles.Length; i++)
             {
                 cfnd = 0;
-                // A path counts only if it contains the extension in all upper or all lower case,
-                // past its first character. "x.Csv" is not counted.
-                hh = allFiles[i].IndexOf(exname); ;
+                // A path counts only if it contains the extension, in any case, past its first
+                // character. "x.Csv" is counted.
+                hh = allFiles[i].IndexOf(exname, StringComparison.OrdinalIgnoreCase); ;
                 if (hh > 0) cfnd = 1;
                 hh = allFiles[i].IndexOf(exname.ToLower()); ;
                 if (hh > 0) cfnd = 1;
@@ -188,7 +188,7 @@ namespace AMDHSPD
             for (int i = 0; i < allFiles.Length; i++)
             {
                 cfnd = 0;
-                hh = allFiles[i].IndexOf(exname); ;
+                hh = allFiles[i].IndexOf(exname, StringComparison.OrdinalIgnoreCase); ;
                 if (hh > 0) cfnd = 1;
                 hh = allFiles[i].IndexOf(exname.ToLower()); ;
                 if (hh > 0) cfnd = 1;

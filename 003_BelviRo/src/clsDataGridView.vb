@@ -22,9 +22,9 @@ Public Class clsDataGridView
         '初期データセットでソートかかる
         Application.DoEvents()
 
-        ' After the clear, row 0 here can only be the new-row placeholder. With no row 0 or no
-        ' columns this throws, and it is outside the Try.
-        Column = DataGridView1(0, 0).OwningColumn
+        ' Column 0 is taken from the columns, since after the clear there may be no row 0 (a
+        ' second call finds the placeholder gone). With no columns this throws, outside the Try.
+        Column = DataGridView1.Columns(0)
         Dim Direction As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending
         If Not DataGridView1.SortedColumn Is Nothing AndAlso DataGridView1.SortedColumn.Equals(Column) Then
             Direction = System.ComponentModel.ListSortDirection.Ascending

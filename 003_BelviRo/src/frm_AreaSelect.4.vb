@@ -332,51 +332,56 @@ Partial Public Class frm_AreaSelect
 
         ' Finds the first file whose name date equals the start date. The range is taken by index,
         ' so file names must be in date order. With no match aryTimeCnt stays 0 and processing
-        ' starts at the first file. An unrecognized extension ends the scan early.
+        ' starts at the first file. An unrecognized extension ends the scan early, and a file whose
+        ' name holds no date is passed over (here and in the end-date scan).
         For i1 = 0 To pRAP_FilesCnt - 1
             stData_File_Name_Time = Get_File_Name_Without(pRAP_Files(i1))
-            If pRAP_Files(i1).IndexOf("zenvalor") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
-                ' For zenvalor/sw2/sw3 names the first character is not part of the date. Chars 1-4 are
-                ' the year, char 5 is the month (A, B, C for 10 to 12) and chars 6-7 are the day,
-                ' e.g. "X2021C05" gives 2021/12/05. A name shorter than 8 characters makes
-                ' Substring throw.
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf("sw2") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".SW2") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf("sw3") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".SW3") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".CSV") > 0 Then
-                ' CSV names start with yyyyMMdd, e.g. "20211205" gives 2021/12/05.
-                stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            Else
-                stData_File_Name_Date = ""
-                stData_File_Name_DayIdx = ""
-                stTimeIdx = ""
-                Exit For
-            End If
+            Try
+                If pRAP_Files(i1).IndexOf(".zenvalor") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
+                    ' For zenvalor/sw2/sw3 names the first character is not part of the date. Chars 1-4 are
+                    ' the year, char 5 is the month (A, B, C for 10 to 12) and chars 6-7 are the day,
+                    ' e.g. "X2021C05" gives 2021/12/05. A name shorter than 8 characters makes
+                    ' Substring throw, and the file is passed over.
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".sw2") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".SW2") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".sw3") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".SW3") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".CSV") > 0 Then
+                    ' CSV names start with yyyyMMdd, e.g. "20211205" gives 2021/12/05.
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                Else
+                    stData_File_Name_Date = ""
+                    stData_File_Name_DayIdx = ""
+                    stTimeIdx = ""
+                    Exit For
+                End If
 
-            fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+                fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+            Catch ex As Exception
+                Continue For
+            End Try
 
             If fundostart = fundoFile Then
                 aryTimeCnt = i1
@@ -390,42 +395,46 @@ Partial Public Class frm_AreaSelect
         RAP_FilesIdx = 0
         For i1 = 0 To pRAP_FilesCnt - 1
             stData_File_Name_Time = Get_File_Name_Without(pRAP_Files(i1))
-            If pRAP_Files(i1).IndexOf(".zenvalor") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf(".sw2") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".SW2") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf(".sw3") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".SW3") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
-                                pRAP_Files(i1).IndexOf(".CSV") > 0 Then
-                stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
-                stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
-                stTimeIdx = stData_File_Name_Time.Substring(6, 2)
-            Else
-                stData_File_Name_Date = ""
-                stData_File_Name_DayIdx = ""
-                stTimeIdx = ""
-                Exit For
-            End If
-            fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+            Try
+                If pRAP_Files(i1).IndexOf(".zenvalor") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".sw2") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".SW2") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".sw3") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".SW3") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
+                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
+                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
+                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
+                                    pRAP_Files(i1).IndexOf(".CSV") > 0 Then
+                    stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
+                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
+                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                Else
+                    stData_File_Name_Date = ""
+                    stData_File_Name_DayIdx = ""
+                    stTimeIdx = ""
+                    Exit For
+                End If
+                fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+            Catch ex As Exception
+                Continue For
+            End Try
 
             If FundoEnd = fundoFile Then
                 RAP_FilesIdx = i1
@@ -544,7 +553,7 @@ Partial Public Class frm_AreaSelect
                         stReadFile = strSaveFile.Trim
                     ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
                             pRAP_Files(i1).IndexOf(".CSV") > 0 Then
-                        lblMsg01.Text = "[" & Get_File_Name(strSaveFile) & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx + 1).ToString & " )"
+                        lblMsg01.Text = "[" & Get_File_Name(strSaveFile) & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - aryTimeCnt + 1).ToString & " )"
                         toolLblMsg1.Text = stBuff & " 雨量データ 読み込み中．．．．"
                         Application.DoEvents()
                         stReadFile = ""

@@ -8,7 +8,7 @@ Public Class frm_main
 
         ' WM_SYSCOMMAND with SC_CLOSE is swallowed, so the title-bar close box and Alt+F4 do
         ' nothing. The program can only be left through Button4.
-        If m.Msg = &H112 And m.WParam.ToInt32 = &HF060 Then
+        If m.Msg = &H112 And (m.WParam.ToInt32 And &HFFF0) = &HF060 Then
             '* 何もしない（閉じるボタンを使用不能にする）
         Else
             '* その他のメッセージは通常とおり
@@ -97,6 +97,7 @@ Public Class frm_main
         ' This lets the hide take effect on screen before ShowDialog blocks.
         Application.DoEvents()
         pDialogWindow.ShowDialog()
+        pDialogWindow.Dispose()
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
         Me.Visible = True
@@ -112,6 +113,7 @@ Public Class frm_main
         Me.Visible = False
         Application.DoEvents()
         pDialogWindow.ShowDialog()
+        pDialogWindow.Dispose()
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
         Me.Visible = True
@@ -127,6 +129,7 @@ Public Class frm_main
         Me.Visible = False
         Application.DoEvents()
         pDialogWindow.ShowDialog()
+        pDialogWindow.Dispose()
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
         Me.Visible = True

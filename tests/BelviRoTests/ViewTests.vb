@@ -62,6 +62,8 @@ Public Class ViewTests
     Public Sub RapInfo_ListsTwoFiles()
         Using f As New frm_RapInfo
             f.Show()
+            ' Load has set up the grid once; setting it up again must not fail.
+            Call New clsDataGridView().Init_DataGridView(f.DataGridView1)
             f.Add_Files({Temp("R2008101.SW2", Hour0 & vbCrLf & Hour1), Temp("one.CSV", Hour1)})
             Dim g As DataGridView = f.DataGridView1
             Assert.Equal(2, g.Rows.Count)

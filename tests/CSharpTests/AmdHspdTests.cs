@@ -39,6 +39,18 @@ public class AmdHspdTests : IDisposable
     }
 
     [Fact]
+    public void FailedSplitKeepsTheSource()
+    {
+        foreach (Func<string, string, string, int> split in new Func<string, string, string, int>[] { clsAmdHspd.MAKE_CSVTIMES_FILEs, clsAmdHspd.MAKE_CSVTIMES_FILEs_IDO, clsAmdHspd.MAKE_CSVTIMES_FILEs_KEIDO })
+        {
+            string src = Path.Combine(dir, "TEMP.CSV");
+            File.WriteAllLines(src, new[] { ",,RAIN,SNOW" });
+            Assert.Equal(-1000, split(src, Path.Combine(dir, "out"), "19601208"));
+            Assert.True(File.Exists(src));
+        }
+    }
+
+    [Fact]
     public void GetAllFilesAppendsOnlyNamesWithThePatternsExtensionAfterACnt()
     {
         foreach (string n in new[] { "a.CSV", "dataCSV.txt", "b.txt" }) File.WriteAllText(Path.Combine(dir, n), "");

@@ -198,6 +198,7 @@ namespace InsLocker
 
                     pos = Info.Next;
                 }
+                Marshal.FreeHGlobal(pAdapterAddress);
 
                 rTemp = macAddr;
                

@@ -39,6 +39,7 @@ namespace GribCmd
 
             string rOldEnvDir = System.Environment.CurrentDirectory;
             string rOldCurDir = Directory.GetCurrentDirectory();
+            int rExitCode = 0;
 
             try
             {
@@ -97,12 +98,12 @@ namespace GribCmd
 
                 if (!clsComParameter.gVersion_Demo)
                 {
-                    Read_RAP_File("HIKARI-INC", rInFile, rOutFile, int.Parse(rHourIndex));
+                    if (Read_RAP_File("HIKARI-INC", rInFile, rOutFile, int.Parse(rHourIndex)) < 0) rExitCode = 1;
                 }
                 else if (Demo_CheckDate(rInFile))
                 {
                     // デモ版は日付が制限される
-                    Read_RAP_File("HIKARI-INC", rInFile, rOutFile, int.Parse(rHourIndex));
+                    if (Read_RAP_File("HIKARI-INC", rInFile, rOutFile, int.Parse(rHourIndex)) < 0) rExitCode = 1;
                 }
 
                 Application.DoEvents();
@@ -111,13 +112,14 @@ namespace GribCmd
             {
                 // メッセージ
                 string rStrMsg = ex.Message;
+                rExitCode = 1;
             }
 
             System.Environment.CurrentDirectory = rOldEnvDir;
             Directory.SetCurrentDirectory(rOldCurDir);
 
             // システム終了
-            System.Environment.Exit(0);
+            System.Environment.Exit(rExitCode);
         }
 
         //----------------------------------------------------------------
