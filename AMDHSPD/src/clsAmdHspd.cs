@@ -60,7 +60,7 @@ namespace AMDHSPD
                 // (2) make original header csv file.
                 string[] wr = null;
                 string wt = "";
-                string aTimestamp = "";
+                string wSuffix = "";
 
                 wt = aTIMPath.Trim();
 
@@ -74,12 +74,12 @@ namespace AMDHSPD
                 i = 0;
                 foreach (string wr1i in wr1)
                 {
-                    aTimestamp = wr2[i];
+                    wSuffix = wr2[i];
                     if (wr1i.Trim().Equals("") == false)
                     {
                         // Dots become underscores. For example, header "CH1.A" with row-1 value
                         // "12.5" gives "<folder>\CH1_Ax12_5.CSV".
-                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + aTimestamp.Replace(".", "_").Trim() + ".CSV";
+                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + wSuffix.Replace(".", "_").Trim() + ".CSV";
                         if (!Directory.Exists(Path.GetDirectoryName(ws3)))
                         {
                             Directory.CreateDirectory(Path.GetDirectoryName(ws3));
@@ -199,7 +199,7 @@ namespace AMDHSPD
                 // (2) make original header csv file.
                 string[] wr = null;
                 string wt = "";
-                string aTimestamp = "";
+                string wSuffix = "";
 
                 wt = aTIMPath.Trim();
 
@@ -213,10 +213,10 @@ namespace AMDHSPD
                 i = 0;
                 foreach (string wr1i in wr1)
                 {
-                    aTimestamp = wr2[i];
+                    wSuffix = wr2[i];
                     if (wr1i.Trim().Equals("") == false)
                     {
-                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + aTimestamp.Replace(".", "_").Trim() + ".CSV";
+                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + wSuffix.Replace(".", "_").Trim() + ".CSV";
                         if (!Directory.Exists(Path.GetDirectoryName(ws3)))
                         {
                             Directory.CreateDirectory(Path.GetDirectoryName(ws3));
@@ -329,7 +329,7 @@ namespace AMDHSPD
                 // (2) make original header csv file.
                 string[] wr = null;
                 string wt = "";
-                string aTimestamp = "";
+                string wSuffix = "";
 
                 wt = aTIMPath.Trim();
 
@@ -343,10 +343,10 @@ namespace AMDHSPD
                 i = 0;
                 foreach (string wr1i in wr1)
                 {
-                    aTimestamp = wr2[i];
+                    wSuffix = wr2[i];
                     if (wr1i.Trim().Equals("") == false)
                     {
-                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + aTimestamp.Replace(".", "_").Trim() + ".CSV";
+                        ws3 = wt.Trim() + "\\" + wr1i.Replace(".", "_").Trim() + "x" + wSuffix.Replace(".", "_").Trim() + ".CSV";
                         if (!Directory.Exists(Path.GetDirectoryName(ws3)))
                         {
                             Directory.CreateDirectory(Path.GetDirectoryName(ws3));
