@@ -110,7 +110,7 @@ Public Class RapFileControl
     End Function
 
     '①範囲のマトリクスCSV
-    Public Shared Function Get_Aria_RainData0(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData0(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Try
             Dim rI As Collections.Generic.List(Of Integer) = Sel(gIdo_XYData, aIdoSt, aIdoEd)
             Dim rK As Collections.Generic.List(Of Integer) = Sel(gKeido_XYData, aKeidoSt, aKeidoEd)
@@ -134,12 +134,12 @@ Public Class RapFileControl
     End Function
 
     '②時系列 TEMP.CSVへ追記
-    Public Shared Function Get_Aria_RainData1A(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData1A(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Return Put_Points(Get_Directory_Name(aFile) & "\TEMP.CSV", Sel(gIdo_XYData, aIdoSt, aIdoEd), Sel(gKeido_XYData, aKeidoSt, aKeidoEd))
     End Function
 
     '②時系列 緯度フォルダ別
-    Public Shared Function Get_Aria_RainData1B(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData1B(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Dim aDir As String = Get_Directory_Name(aFile)
         Dim rK As Collections.Generic.List(Of Integer) = Sel(gKeido_XYData, aKeidoSt, aKeidoEd)
         Dim rRet As Integer = 0
@@ -155,7 +155,7 @@ Public Class RapFileControl
     End Function
 
     '②時系列 経度フォルダ別
-    Public Shared Function Get_Aria_RainData1C(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData1C(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Dim aDir As String = Get_Directory_Name(aFile)
         Dim rI As Collections.Generic.List(Of Integer) = Sel(gIdo_XYData, aIdoSt, aIdoEd)
         Dim rRet As Integer = 0
@@ -171,7 +171,7 @@ Public Class RapFileControl
     End Function
 
     '③1次メッシュ単位の平均の時系列
-    Public Shared Function Get_Aria_RainData2(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData2(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Dim aDir As String = Get_Directory_Name(aFile)
         Dim rI As Collections.Generic.List(Of Integer) = Sel(gIdo_XYData, aIdoSt, aIdoEd)
         Dim rK As Collections.Generic.List(Of Integer) = Sel(gKeido_XYData, aKeidoSt, aKeidoEd)
@@ -195,7 +195,7 @@ Public Class RapFileControl
     End Function
 
     '②時系列 TEMP.CSVを地点別ファイルに分割
-    Public Shared Function Get_Aria_RainData1A_TIME(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
+    Public Shared Function Get_Area_RainData1A_TIME(ByVal aFile As String, ByVal aIdoSt As Double, ByVal aKeidoSt As Double, ByVal aIdoEd As Double, ByVal aKeidoEd As Double, ByVal aOutType As Integer, ByVal aDirType As String) As Integer
         Return AMDHSPD.clsAmdHspd.MAKE_CSVTIMES_FILEs(aFile, Get_Directory_Name(aFile), TIME_FLAG)
     End Function
 

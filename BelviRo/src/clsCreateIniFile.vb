@@ -39,7 +39,7 @@ Public Class clsCreateIniFile
     Private Const DESEC_KEY_CHECK2 As String = "Check2"
     Private Const DESEC_KEY_DATEST As String = "DateStart"
     Private Const DESEC_KEY_DATEED As String = "DateEnd"
-    Private Const DESEC_KEY_ALLEREA As String = "AllArea"
+    Private Const DESEC_KEY_ALLAREA As String = "AllArea"
     Private Const DESEC_KEY_IDOST As String = "IdoStart"
     Private Const DESEC_KEY_IDOED As String = "IdoEnd"
     Private Const DESEC_KEY_KEIDOST As String = "KeidoStart"
@@ -221,7 +221,7 @@ Err_ReadIniSystem_Key:
 
         'AllArea
         dat_Renamed = Space(256)
-        return_code = GetPrivateProfileString(DESEC_DAT, DESEC_KEY_ALLEREA, "", dat_Renamed, 256, userIniPath & "\" & INIFILE_NAME)
+        return_code = GetPrivateProfileString(DESEC_DAT, DESEC_KEY_ALLAREA, "", dat_Renamed, 256, userIniPath & "\" & INIFILE_NAME)
         dat_Renamed = dat_Renamed.Replace(vbNullChar, "")
         aAllArea = Trim(dat_Renamed)
 
@@ -377,7 +377,7 @@ Err_WriteIniSystem_Key:
             userIniPath & "\" & INIFILE_NAME)
 
         return_code = WritePrivateProfileString(DESEC_DAT, _
-            DESEC_KEY_ALLEREA, Trim(aAllArea), _
+            DESEC_KEY_ALLAREA, Trim(aAllArea), _
             userIniPath & "\" & INIFILE_NAME)
 
         return_code = WritePrivateProfileString(DESEC_DAT, _

@@ -62,32 +62,32 @@ Public Class clsDataGridView
                                      ByVal aData1 As String, ByVal aData2 As String, ByVal aData3 As String, _
                                      ByVal aData4 As String, ByVal aData5 As String)
 
-        Dim LvCnt1 As Integer
+        Dim RowCnt As Integer
 
         ' This is the index of the row about to be added, and it is right only while
         ' AllowUserToAddRows is False. Example: 3 rows give index 3 and the number "4".
-        LvCnt1 = DataGridView1.Rows.Count
+        RowCnt = DataGridView1.Rows.Count
         ' Any error, such as fewer than six columns, leaves the row partly filled and is ignored.
         Try
             DataGridView1.Rows.Add()
-            DataGridView1(0, LvCnt1).Value = CStr(LvCnt1 + 1).Trim
-            DataGridView1(1, LvCnt1).Value = CStr(aData1).Trim
-            DataGridView1(2, LvCnt1).Value = CStr(aData2).Trim
-            DataGridView1(3, LvCnt1).Value = CStr(aData3).Trim
-            DataGridView1(4, LvCnt1).Value = CStr(aData4).Trim
-            DataGridView1(5, LvCnt1).Value = CStr(aData5).Trim
+            DataGridView1(0, RowCnt).Value = CStr(RowCnt + 1).Trim
+            DataGridView1(1, RowCnt).Value = CStr(aData1).Trim
+            DataGridView1(2, RowCnt).Value = CStr(aData2).Trim
+            DataGridView1(3, RowCnt).Value = CStr(aData3).Trim
+            DataGridView1(4, RowCnt).Value = CStr(aData4).Trim
+            DataGridView1(5, RowCnt).Value = CStr(aData5).Trim
 
             ' SelectionForeColor shows only while the row is selected; the normal text color is
             ' unchanged.
-            DataGridView1(0, LvCnt1).Style.SelectionForeColor = aForColor
-            DataGridView1(1, LvCnt1).Style.SelectionForeColor = aForColor
-            DataGridView1(2, LvCnt1).Style.SelectionForeColor = aForColor
-            DataGridView1(3, LvCnt1).Style.SelectionForeColor = aForColor
-            DataGridView1(4, LvCnt1).Style.SelectionForeColor = aForColor
-            DataGridView1(5, LvCnt1).Style.SelectionForeColor = aForColor
+            DataGridView1(0, RowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(1, RowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(2, RowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(3, RowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(4, RowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(5, RowCnt).Style.SelectionForeColor = aForColor
 
             ' With FullRowSelect this selects the row and scrolls it into view.
-            DataGridView1.CurrentCell = DataGridView1(1, LvCnt1)
+            DataGridView1.CurrentCell = DataGridView1(1, RowCnt)
             DataGridView1.Refresh()
         Catch ex As Exception
         End Try
@@ -95,29 +95,29 @@ Public Class clsDataGridView
     End Sub
 
     Public Sub Chg_DataGridView1(ByVal DataGridView1 As System.Windows.Forms.DataGridView, _
-                                 ByVal aRaowCnt As Integer, _
+                                 ByVal aRowCnt As Integer, _
                                  ByVal aForColor As System.Drawing.Color, _
                                  ByVal aData1 As String, ByVal aData2 As String, ByVal aData3 As String, _
                                  ByVal aData4 As String, ByVal aData5 As String)
 
         Try
-            ' aRaowCnt is the 0-based row index, and the number cell is rewritten as index+1. An
+            ' aRowCnt is the 0-based row index, and the number cell is rewritten as index+1. An
             ' out-of-range index throws before any cell changes, and the error is ignored.
-            DataGridView1(0, aRaowCnt).Value = CStr(aRaowCnt + 1).Trim
-            DataGridView1(1, aRaowCnt).Value = CStr(aData1).Trim
-            DataGridView1(2, aRaowCnt).Value = CStr(aData2).Trim
-            DataGridView1(3, aRaowCnt).Value = CStr(aData3).Trim
-            DataGridView1(4, aRaowCnt).Value = CStr(aData4).Trim
-            DataGridView1(5, aRaowCnt).Value = CStr(aData5).Trim
+            DataGridView1(0, aRowCnt).Value = CStr(aRowCnt + 1).Trim
+            DataGridView1(1, aRowCnt).Value = CStr(aData1).Trim
+            DataGridView1(2, aRowCnt).Value = CStr(aData2).Trim
+            DataGridView1(3, aRowCnt).Value = CStr(aData3).Trim
+            DataGridView1(4, aRowCnt).Value = CStr(aData4).Trim
+            DataGridView1(5, aRowCnt).Value = CStr(aData5).Trim
 
-            DataGridView1(0, aRaowCnt).Style.SelectionForeColor = aForColor
-            DataGridView1(1, aRaowCnt).Style.SelectionForeColor = aForColor
-            DataGridView1(2, aRaowCnt).Style.SelectionForeColor = aForColor
-            DataGridView1(3, aRaowCnt).Style.SelectionForeColor = aForColor
-            DataGridView1(4, aRaowCnt).Style.SelectionForeColor = aForColor
-            DataGridView1(5, aRaowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(0, aRowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(1, aRowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(2, aRowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(3, aRowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(4, aRowCnt).Style.SelectionForeColor = aForColor
+            DataGridView1(5, aRowCnt).Style.SelectionForeColor = aForColor
 
-            DataGridView1.CurrentCell = DataGridView1(1, aRaowCnt)
+            DataGridView1.CurrentCell = DataGridView1(1, aRowCnt)
             DataGridView1.Refresh()
         Catch ex As Exception
         End Try

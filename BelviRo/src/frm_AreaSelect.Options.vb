@@ -11,7 +11,7 @@ Partial Public Class frm_AreaSelect
     Private clsCommon As clsComParameter
 
     ' すべてのサブディレクトリから読込チェックボックス
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllArea.CheckedChanged
+    Private Sub chkAllArea_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllArea.CheckedChanged
         If chkAllArea.Checked = True Then 'チェックが付けられた場合
 
             ' "*" stands for every subdirectory in place of a numeric bound. Unchecking the box
@@ -35,7 +35,7 @@ Partial Public Class frm_AreaSelect
         Dim WStr As String
         Dim aStartDay As String = ""
         Dim aEndDay As String = ""
-        Dim aOutScdt As String = ""
+        Dim aJapan2World As String = ""
         ' Under Option Strict Off the index becomes a string, so "-1" is written when nothing is
         ' selected.
         Dim aOutType As String = cmbOutType.SelectedIndex
@@ -49,8 +49,8 @@ Partial Public Class frm_AreaSelect
         Call IniFile.WriteIniSystem_Key(txtDir.Text, txtSubFile.Text, _
                      txtDir2.Text, aOutType, aSaveIdoDir)
 
-        aOutScdt = "0"
-        If chkJapan2World.Checked Then aOutScdt = "1"
+        aJapan2World = "0"
+        If chkJapan2World.Checked Then aJapan2World = "1"
 
         ' aOutType now holds the delete flag for the data section. The output type index has
         ' already been written to the system section above.
@@ -69,7 +69,7 @@ Partial Public Class frm_AreaSelect
         If chkAllArea.Checked Then aSaveIdoDir = "1"
 
         Call IniFile.WriteIniData_Key(txtDIdo.Text, txtDKeido.Text, _
-                        aOutScdt, aOutType, _
+                        aJapan2World, aOutType, _
                         aStartDay, aEndDay, _
                         aSaveIdoDir, _
                         txtIdoSt.Text, txtIdoEd.Text, _
@@ -223,8 +223,8 @@ Partial Public Class frm_AreaSelect
         End Try
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim cFlmIdoKeido As New frm_IdoKeido()
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim cFrmIdoKeido As New frm_IdoKeido()
 
         ' The child dialog reads and writes these shared fields. They are copied back below only
         ' when gOk_CancelFlag is True.
@@ -237,11 +237,11 @@ Partial Public Class frm_AreaSelect
         Application.DoEvents()
         '親フォームの中心に表示
         gLocationXY = Me.Location()
-        cFlmIdoKeido.ShowDialog()
+        cFrmIdoKeido.ShowDialog()
         ' キャンセルボタン押下の場合
         If gOk_CancelFlag = False Then
             Application.DoEvents()
-            cFlmIdoKeido.Dispose()
+            cFrmIdoKeido.Dispose()
             Exit Sub
         Else
         End If
@@ -256,7 +256,7 @@ Partial Public Class frm_AreaSelect
         txtKeidoEd.Text = glblKeidoEd.Trim()
 
         Application.DoEvents()
-        cFlmIdoKeido.Dispose()
+        cFrmIdoKeido.Dispose()
         Exit Sub
 
     End Sub

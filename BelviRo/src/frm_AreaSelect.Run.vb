@@ -9,7 +9,7 @@ Partial Public Class frm_AreaSelect
     ''' runs the time-series pass. All work runs on the UI thread, and DoEvents keeps the form and
     ''' the stop box responsive.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
+    Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
 
         pSubFileName = txtSubFile.Text.Trim
 
@@ -114,9 +114,9 @@ Partial Public Class frm_AreaSelect
         Application.DoEvents()
 
 
-        Dim frmKaunin As Form
+        Dim frmKakunin As Form
 
-        frmKaunin = New frm_Kakunin
+        frmKakunin = New frm_Kakunin
 
         glblSubFile = txtSubFile.Text.Trim
 
@@ -216,7 +216,7 @@ Partial Public Class frm_AreaSelect
 
         Application.DoEvents()
         gLocationXY = Me.Location
-        frmKaunin.ShowDialog()
+        frmKakunin.ShowDialog()
 
         ' Cancel returns before the ini writes below, so nothing from this run is saved.
         If gOk_CancelFlag = False Then
@@ -229,13 +229,13 @@ Partial Public Class frm_AreaSelect
             Button4.Enabled = True
             Me.Cursor = Cursors.Default
             Application.DoEvents()
-            frmKaunin.Dispose()
+            frmKakunin.Dispose()
             chkStop.Checked = False
             chkStop.Visible = False
             Exit Sub
         End If
 
-        frmKaunin.Dispose()
+        frmKakunin.Dispose()
 
         Dim AreaSelect As String = ""
         Dim Fundo As String = ""
@@ -285,9 +285,9 @@ Partial Public Class frm_AreaSelect
         Application.DoEvents()
 
         Dim i1 As Integer
-        Dim stData_File_Name_Time As String
-        Dim stData_File_Name_Date As String
-        Dim stData_File_Name_DayIdx As String
+        Dim stData_File_Name As String
+        Dim stData_File_Name_Year As String
+        Dim stData_File_Name_Month As String
 
         Dim strSaveFile As String
         Dim stBuff As String
@@ -297,7 +297,7 @@ Partial Public Class frm_AreaSelect
         Dim RAP_FilesIdx As Integer
         Dim aryTimeCnt As Integer
         Dim TimeIdxCnt As Integer
-        Dim stTimeIdx As String
+        Dim stData_File_Name_Day As String
         Dim JikeiretsuFilesCnt As Integer
         Dim sfd As String
         Dim OutPutType As Integer
@@ -335,7 +335,7 @@ Partial Public Class frm_AreaSelect
         ' starts at the first file. An unrecognized extension ends the scan early, and a file whose
         ' name holds no date is passed over (here and in the end-date scan).
         For i1 = 0 To pRAP_FilesCnt - 1
-            stData_File_Name_Time = Get_File_Name_Without(pRAP_Files(i1))
+            stData_File_Name = Get_File_Name_Without(pRAP_Files(i1))
             Try
                 If pRAP_Files(i1).IndexOf(".zenvalor") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
@@ -343,42 +343,42 @@ Partial Public Class frm_AreaSelect
                     ' the year, char 5 is the month (A, B, C for 10 to 12) and chars 6-7 are the day,
                     ' e.g. "X2021C05" gives 2021/12/05. A name shorter than 8 characters makes
                     ' Substring throw, and the file is passed over.
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".sw2") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".SW2") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".sw3") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".SW3") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".CSV") > 0 Then
                     ' CSV names start with yyyyMMdd, e.g. "20211205" gives 2021/12/05.
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(0, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(4, 2)
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 Else
-                    stData_File_Name_Date = ""
-                    stData_File_Name_DayIdx = ""
-                    stTimeIdx = ""
+                    stData_File_Name_Year = ""
+                    stData_File_Name_Month = ""
+                    stData_File_Name_Day = ""
                     Exit For
                 End If
 
-                fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+                fundoFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
             Catch ex As Exception
                 Continue For
             End Try
@@ -394,44 +394,44 @@ Partial Public Class frm_AreaSelect
         ' run.
         RAP_FilesIdx = 0
         For i1 = 0 To pRAP_FilesCnt - 1
-            stData_File_Name_Time = Get_File_Name_Without(pRAP_Files(i1))
+            stData_File_Name = Get_File_Name_Without(pRAP_Files(i1))
             Try
                 If pRAP_Files(i1).IndexOf(".zenvalor") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".ZENVALOR") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".sw2") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".SW2") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".sw3") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".SW3") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(1, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(5, 1)
-                    If stData_File_Name_DayIdx.Trim = "A" Then stData_File_Name_DayIdx = "10"
-                    If stData_File_Name_DayIdx.Trim = "B" Then stData_File_Name_DayIdx = "11"
-                    If stData_File_Name_DayIdx.Trim = "C" Then stData_File_Name_DayIdx = "12"
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(1, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(5, 1)
+                    If stData_File_Name_Month.Trim = "A" Then stData_File_Name_Month = "10"
+                    If stData_File_Name_Month.Trim = "B" Then stData_File_Name_Month = "11"
+                    If stData_File_Name_Month.Trim = "C" Then stData_File_Name_Month = "12"
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
                                     pRAP_Files(i1).IndexOf(".CSV") > 0 Then
-                    stData_File_Name_Date = stData_File_Name_Time.Substring(0, 4)
-                    stData_File_Name_DayIdx = stData_File_Name_Time.Substring(4, 2)
-                    stTimeIdx = stData_File_Name_Time.Substring(6, 2)
+                    stData_File_Name_Year = stData_File_Name.Substring(0, 4)
+                    stData_File_Name_Month = stData_File_Name.Substring(4, 2)
+                    stData_File_Name_Day = stData_File_Name.Substring(6, 2)
                 Else
-                    stData_File_Name_Date = ""
-                    stData_File_Name_DayIdx = ""
-                    stTimeIdx = ""
+                    stData_File_Name_Year = ""
+                    stData_File_Name_Month = ""
+                    stData_File_Name_Day = ""
                     Exit For
                 End If
-                fundoFile = CDate(stData_File_Name_Date.Trim & "/" & stData_File_Name_DayIdx.Trim & "/" & stTimeIdx.Trim & " 00:00:00")
+                fundoFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
             Catch ex As Exception
                 Continue For
             End Try
@@ -611,15 +611,15 @@ Partial Public Class frm_AreaSelect
                         ' stDirType 0, 1 or 2. Type 2 has its own routine, and any other index
                         ' extracts nothing.
                         If OutPutType = 0 Then
-                            Get_Aria_RainData0(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '①日単位
+                            Get_Area_RainData0(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '①日単位
                         ElseIf OutPutType = 1 And CDbl(stDirType) = 0 Then
-                            Get_Aria_RainData1A(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
+                            Get_Area_RainData1A(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
                         ElseIf OutPutType = 1 And CDbl(stDirType) = 1 Then
-                            Get_Aria_RainData1B(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
+                            Get_Area_RainData1B(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
                         ElseIf OutPutType = 1 And CDbl(stDirType) = 2 Then
-                            Get_Aria_RainData1C(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
+                            Get_Area_RainData1C(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
                         ElseIf OutPutType = 2 Then
-                            Get_Aria_RainData2(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
+                            Get_Area_RainData2(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
 
                         End If
 
@@ -706,7 +706,7 @@ Partial Public Class frm_AreaSelect
             ' does nothing here.
             If OutPutType = 0 Then
             ElseIf OutPutType = 1 And CDbl(stDirType) = 0 Then
-                Get_Aria_RainData1A_TIME(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
+                Get_Area_RainData1A_TIME(strSaveFile, pIdoSt, pKeidoSt, pIdoEd, pKeidoEd, OutPutType, stDirType) '②時系列単位地域選択用1
 
             End If
         End If

@@ -45,11 +45,11 @@ Public Class RapFileControlTests
         RapFileControl.FileRead_RAP_Data(f, 0)
         Dim aDir As String = Path.GetDirectoryName(f)
         ' Bounds in reverse order, the east one computed as the form does.
-        RapFileControl.Get_Aria_RainData0(aDir & "\X.CSV", 35.9917, 139.0 + 0.0125 * 3, 36.0, 139.0125, 0, "0")
+        RapFileControl.Get_Area_RainData0(aDir & "\X.CSV", 35.9917, 139.0 + 0.0125 * 3, 36.0, 139.0125, 0, "0")
         Assert.Equal("2008/01/01 00:00|,139.0125,139.025,139.0375|36,2,3,4|35.9917,6,7,8|", Lines(aDir & "\20080101_0000.CSV"))
         RapFileControl.gJapan2World = True
         Try
-            RapFileControl.Get_Aria_RainData0(aDir & "\X.CSV", 36.0, 139.0, 36.0, 139.0, 0, "0")
+            RapFileControl.Get_Area_RainData0(aDir & "\X.CSV", 36.0, 139.0, 36.0, 139.0, 0, "0")
         Finally
             RapFileControl.gJapan2World = False
         End Try
@@ -64,10 +64,10 @@ Public Class RapFileControlTests
         File.WriteAllText(aDir & "\IN1.CSV", Hour1)
         For Each h As String In {f, aDir & "\IN1.CSV"}
             RapFileControl.FileRead_RAP_Data(h, 0)
-            RapFileControl.Get_Aria_RainData1A(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "0")
+            RapFileControl.Get_Area_RainData1A(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "0")
         Next
         Assert.Equal(",,36,36,35.9917,35.9917|,,139.0125,139.025,139.0125,139.025|2008/01/01,00:00,2,3,6,7|2008/01/01,01:00,102,103,106,107|", Lines(aDir & "\TEMP.CSV"))
-        Assert.Equal(0, RapFileControl.Get_Aria_RainData1A_TIME(aDir & "\TEMP.CSV", 0, 0, 0, 0, 1, "0"))
+        Assert.Equal(0, RapFileControl.Get_Area_RainData1A_TIME(aDir & "\TEMP.CSV", 0, 0, 0, 0, 1, "0"))
         Assert.False(File.Exists(aDir & "\TEMP.CSV"))
         Assert.Empty(Directory.GetDirectories(aDir))
         Assert.Equal(6, Directory.GetFiles(aDir).Length)
@@ -79,10 +79,10 @@ Public Class RapFileControlTests
         Dim f As String = Temp("IN.CSV", Hour0)
         Dim aDir As String = Path.GetDirectoryName(f)
         RapFileControl.FileRead_RAP_Data(f, 0)
-        RapFileControl.Get_Aria_RainData1B(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "1")
+        RapFileControl.Get_Area_RainData1B(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "1")
         Assert.Equal(2, Directory.GetFiles(aDir & "\35.9917").Length)
         Assert.Equal("2008/01/01,00:00,3|", Lines(aDir & "\36\36x139_025.CSV"))
-        RapFileControl.Get_Aria_RainData1C(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "2")
+        RapFileControl.Get_Area_RainData1C(aDir & "\X.CSV", 36.0, 139.0125, 35.9917, 139.025, 1, "2")
         Assert.Equal("2008/01/01,00:00,7|", Lines(aDir & "\139.025\35_9917x139_025.CSV"))
         Assert.Equal(2, Directory.GetFiles(aDir & "\139.0125").Length)
         Assert.Equal(1, Directory.GetFiles(aDir).Length)
@@ -96,7 +96,7 @@ Public Class RapFileControlTests
         RapFileControl.gDIdoCnt = 2
         RapFileControl.gDKeidoCnt = 2
         Try
-            Assert.Equal(0, RapFileControl.Get_Aria_RainData2(aDir & "\X.CSV", 36.0, 139.0, 35.9833, 139.0375, 2, "0"))
+            Assert.Equal(0, RapFileControl.Get_Area_RainData2(aDir & "\X.CSV", 36.0, 139.0, 35.9833, 139.0375, 2, "0"))
         Finally
             RapFileControl.gDIdoCnt = 80
             RapFileControl.gDKeidoCnt = 80
