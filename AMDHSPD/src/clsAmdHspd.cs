@@ -21,8 +21,6 @@ namespace AMDHSPD
             int rtn = 0;
             int i = 0;
             int j = 0;
-            string ws = "";
-            string exName = "";
             string[] ar = null;
 
             Encoding cdx = Encoding.GetEncoding("shift_jis");
@@ -40,11 +38,6 @@ namespace AMDHSPD
                 {
                     return (-1);
                 }
-
-                exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                // The first four characters of the file name (fewer for a shorter name). The trimmed
-                // prefix is not used later.
-                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -52,7 +45,6 @@ namespace AMDHSPD
                 // still advances, so wr[i] stays aligned with the header.
                 string[] wr1 = ar[0].Split(',');
 
-                string ws2 = ar[1];
                 // Row 1 supplies each column's file-name suffix. It must have at least as many
                 // fields as row 0, or wr2[i] throws. A one-line file also throws here.
                 string[] wr2 = ar[1].Split(',');
@@ -125,11 +117,9 @@ namespace AMDHSPD
                 }       // End foreach
                 #endregion
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -1000;
-
-                string ss = Ex.Message;
             }
             #region
             try
@@ -153,11 +143,9 @@ namespace AMDHSPD
                     System.Windows.Forms.Application.DoEvents();
                 }
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -2000;
-
-                string ss = Ex.Message;
             }
             #endregion
 
@@ -169,8 +157,6 @@ namespace AMDHSPD
             int rtn = 0;
             int i = 0;
             int j = 0;
-            string ws = "";
-            string exName = "";
             string[] ar = null;
 
             Encoding cdx = Encoding.GetEncoding("shift_jis");
@@ -183,9 +169,6 @@ namespace AMDHSPD
                 {
                     return (-1);
                 }
-
-                exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -193,7 +176,6 @@ namespace AMDHSPD
                 // present and equally wide.
                 string[] wr1 = ar[0].Split(',');
 
-                string ws2 = ar[1];
                 string[] wr2 = ar[1].Split(',');
 
                 // (2) make original header csv file.
@@ -256,11 +238,9 @@ namespace AMDHSPD
                 }       // End foreach
                 #endregion
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -1000;
-
-                string ss = Ex.Message;
             }
             #region
             // The source is deleted only after a whole split. A -1000 failure and the early -1
@@ -282,11 +262,9 @@ namespace AMDHSPD
                     System.Windows.Forms.Application.DoEvents();
                 }
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -2000;
-
-                string ss = Ex.Message;
             }
             #endregion
 
@@ -298,8 +276,6 @@ namespace AMDHSPD
             int rtn = 0;
             int i = 0;
             int j = 0;
-            string ws = "";
-            string exName = "";
             string[] ar = null;
 
             Encoding cdx = Encoding.GetEncoding("shift_jis");
@@ -313,9 +289,6 @@ namespace AMDHSPD
                 {
                     return (-1);
                 }
-
-                exName = clsAmdHspd.Get_File_Name_Without(aTargetFile);
-                ws = exName.Substring(0, Math.Min(4, exName.Length)).Trim();
                 #endregion
 
                 #region
@@ -323,7 +296,6 @@ namespace AMDHSPD
                 // present and equally wide.
                 string[] wr1 = ar[0].Split(',');
 
-                string ws2 = ar[1];
                 string[] wr2 = ar[1].Split(',');
 
                 // (2) make original header csv file.
@@ -386,11 +358,9 @@ namespace AMDHSPD
                 }       // End foreach
                 #endregion
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -1000;
-
-                string ss = Ex.Message;
             }
             #region
             // The source is deleted only after a whole split. A -1000 failure and the early -1
@@ -412,11 +382,9 @@ namespace AMDHSPD
                     System.Windows.Forms.Application.DoEvents();
                 }
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
                 rtn = -2000;
-
-                string ss = Ex.Message;
             }
             #endregion
 

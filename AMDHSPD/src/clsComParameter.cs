@@ -180,9 +180,8 @@ namespace AMDHSPD
                     Application.DoEvents();
                 }
             }
-            catch (Exception Ex)
+            catch (Exception)
             {
-                string ss = Ex.Message;
             }
 
             for (int i = 0; i < allFiles.Length; i++)

@@ -188,10 +188,8 @@ namespace GribCmd
 
 
            }
-           catch (Exception ex)
+           catch (Exception)
            {
-
-               string rStrMsg = ex.Message;
                return -1;
 
            }
@@ -231,9 +229,8 @@ namespace GribCmd
                    }
                }
            }
-           catch (Exception ex)
+           catch (Exception)
            {
-               string rStrMsg = ex.Message;
                return -1;
            }
 
@@ -253,10 +250,8 @@ namespace GribCmd
                System.Diagnostics.Process proc = System.Diagnostics.Process.GetProcessById(aProcId);
                proc.Kill();
            }
-           catch (Exception ex)
+           catch (Exception)
            {
-
-               string rStrMsg = ex.Message;
                return -1;
            }
 
@@ -390,10 +385,8 @@ namespace GribCmd
                }
 
            }
-           catch (Exception ex)
+           catch (Exception)
            {
-               string rStrMsg = ex.Message;
-
            }
 
            // ファイル一覧を1つずつ取得
@@ -527,9 +520,8 @@ namespace GribCmd
                    System.Windows.Forms.Application.DoEvents();
                }
            }
-           catch (Exception ex)
+           catch (Exception)
            {
-               string rStrMsg = ex.Message;
                return false;
            }
 
