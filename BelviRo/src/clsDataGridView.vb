@@ -71,11 +71,11 @@ Public Class clsDataGridView
         Try
             DataGridView1.Rows.Add()
             DataGridView1(0, RowCnt).Value = CStr(RowCnt + 1).Trim
-            DataGridView1(1, RowCnt).Value = CStr(aData1).Trim
-            DataGridView1(2, RowCnt).Value = CStr(aData2).Trim
-            DataGridView1(3, RowCnt).Value = CStr(aData3).Trim
-            DataGridView1(4, RowCnt).Value = CStr(aData4).Trim
-            DataGridView1(5, RowCnt).Value = CStr(aData5).Trim
+            DataGridView1(1, RowCnt).Value = aData1.Trim
+            DataGridView1(2, RowCnt).Value = aData2.Trim
+            DataGridView1(3, RowCnt).Value = aData3.Trim
+            DataGridView1(4, RowCnt).Value = aData4.Trim
+            DataGridView1(5, RowCnt).Value = aData5.Trim
 
             ' SelectionForeColor shows only while the row is selected; the normal text color is
             ' unchanged.
@@ -104,11 +104,11 @@ Public Class clsDataGridView
             ' aRowCnt is the 0-based row index, and the number cell is rewritten as index+1. An
             ' out-of-range index throws before any cell changes, and the error is ignored.
             DataGridView1(0, aRowCnt).Value = CStr(aRowCnt + 1).Trim
-            DataGridView1(1, aRowCnt).Value = CStr(aData1).Trim
-            DataGridView1(2, aRowCnt).Value = CStr(aData2).Trim
-            DataGridView1(3, aRowCnt).Value = CStr(aData3).Trim
-            DataGridView1(4, aRowCnt).Value = CStr(aData4).Trim
-            DataGridView1(5, aRowCnt).Value = CStr(aData5).Trim
+            DataGridView1(1, aRowCnt).Value = aData1.Trim
+            DataGridView1(2, aRowCnt).Value = aData2.Trim
+            DataGridView1(3, aRowCnt).Value = aData3.Trim
+            DataGridView1(4, aRowCnt).Value = aData4.Trim
+            DataGridView1(5, aRowCnt).Value = aData5.Trim
 
             DataGridView1(0, aRowCnt).Style.SelectionForeColor = aForColor
             DataGridView1(1, aRowCnt).Style.SelectionForeColor = aForColor

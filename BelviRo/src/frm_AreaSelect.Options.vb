@@ -32,7 +32,6 @@ Partial Public Class frm_AreaSelect
     End Sub
 
     Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim WStr As String
         Dim aStartDay As String = ""
         Dim aEndDay As String = ""
         Dim aJapan2World As String = ""

@@ -238,14 +238,8 @@ Partial Public Class frm_AreaSelect
         frmKakunin.Dispose()
 
         Dim AreaSelect As String = ""
-        Dim Fundo As String = ""
-        Dim RapSelect As String = ""
-        Dim DataSt11 As String = ""
-        Dim DataEd11 As String = ""
         Dim OUTType As String = ""
         Dim SAVE_Time_Dir_Flag As String = ""
-        Dim DIdoCnt As String = ""
-        Dim DKeidoCnt As String = ""
         Dim JapanWorld As String = ""
         Dim DeleteFlag As String = ""
 
@@ -299,7 +293,6 @@ Partial Public Class frm_AreaSelect
         Dim TimeIdxCnt As Integer
         Dim stData_File_Name_Day As String
         Dim JikeiretsuFilesCnt As Integer
-        Dim sfd As String
         Dim OutPutType As Integer
 
         Dim fundostart As Date
@@ -308,8 +301,6 @@ Partial Public Class frm_AreaSelect
 
         TimeIdxCnt = 0
         OutPutType = gOutPut_Type
-
-        sfd = mocComParameter.ComParam.Get_UserPath & "\ZENVALOR_Temp.CSV"
 
         lblMsg01.Text = "[0000/00/00 00:00:00]  ( 0/ " & pRAP_FilesCnt.ToString & " )"
         Dim startTime As DateTime = DateTime.Now
@@ -452,12 +443,9 @@ Partial Public Class frm_AreaSelect
 
         Dim DirAdd As Integer
         Dim DayCnt As Integer
-        Dim DayCnts As Integer
 
         DirAdd = 0
         DayCnt = 0
-        ' Inclusive count of files in the range, e.g. start index 3 and end index 9 give 7.
-        DayCnts = RAP_FilesIdx - aryTimeCnt + 1
 
         For i1 = aryTimeCnt To RAP_FilesIdx
             ' Stop is checked before each file and after each time slot. No clears the box and
@@ -674,8 +662,6 @@ Partial Public Class frm_AreaSelect
         ' After a Yes in the loop chkStop is left checked, so that check asks again.
         DirAdd = 0
         DayCnt = 0
-
-        DayCnts = RAP_FilesIdx - aryTimeCnt + 1
 
         '時系列データ　かつ　指定範囲選択したら
         If Area_Select_Flag = 0 And gOutPut_Type = 0 Then

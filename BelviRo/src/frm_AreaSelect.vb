@@ -66,7 +66,6 @@ Partial Public Class frm_AreaSelect
 
 
         Dim i As Integer
-        Dim wIniPathFile_String As String
         Dim wYear_String As String
         Dim wMDate_String As String
         Dim wArea1_String As String
@@ -120,7 +119,7 @@ Partial Public Class frm_AreaSelect
             Me.cmbSt1.Items.Add((wNendo - i).ToString.Trim())
             Me.cmbEd1.Items.Add((wNendo - i).ToString.Trim())
             '///1988年まで入れる
-            If CInt(wNendo - i) <= 1988 Then Exit For
+            If wNendo - i <= 1988 Then Exit For
         Next i
         Me.cmbSt1.SelectedIndex = 0
         Me.cmbEd1.SelectedIndex = 0
