@@ -18,7 +18,6 @@ Namespace My
             mocComParameter.gVer_String = "Ver.2.10"
             mocComParameter.gSoftWare_String = "土壌雨量指数(ZENVALOR))抽出変換 Professional Ver.2.43"
             mocComParameter.DEF_OUTPUT_DIR = ""
-            mocComParameter.ComParam = New clsComParameter
             Me.MainForm = Global.BelviRo.frm_main
         End Sub
     End Class
