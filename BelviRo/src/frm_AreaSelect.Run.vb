@@ -289,15 +289,15 @@ Partial Public Class frm_AreaSelect
         Dim stDirType As String
 
         Dim RAP_FilesIdx As Integer
-        Dim aryTimeCnt As Integer
+        Dim RAP_FilesIdxSt As Integer
         Dim TimeIdxCnt As Integer
         Dim stData_File_Name_Day As String
         Dim JikeiretsuFilesCnt As Integer
         Dim OutPutType As Integer
 
-        Dim fundostart As Date
-        Dim FundoEnd As Date
-        Dim fundoFile As Date
+        Dim dDateSt As Date
+        Dim dDateEd As Date
+        Dim dDateFile As Date
 
         TimeIdxCnt = 0
         OutPutType = gOutPut_Type
@@ -313,16 +313,16 @@ Partial Public Class frm_AreaSelect
         DataSt3 = cmbSt3.Text.Trim
         ' Both dates are fixed at midnight so they compare equal to the midnight dates built from
         ' file names.
-        fundostart = CDate(DataSt1 & "/" & DataSt2 & "/" & DataSt3 & " 00:00:00")
+        dDateSt = CDate(DataSt1 & "/" & DataSt2 & "/" & DataSt3 & " 00:00:00")
         DataEd1 = cmbEd1.Text.Trim
         DataEd2 = cmbEd2.Text.Trim
         DataEd3 = cmbEd3.Text.Trim
-        FundoEnd = CDate(DataEd1 & "/" & DataEd2 & "/" & DataEd3 & " 00:00:00")
+        dDateEd = CDate(DataEd1 & "/" & DataEd2 & "/" & DataEd3 & " 00:00:00")
 
-        aryTimeCnt = 0
+        RAP_FilesIdxSt = 0
 
         ' Finds the first file whose name date equals the start date. The range is taken by index,
-        ' so file names must be in date order. With no match aryTimeCnt stays 0 and processing
+        ' so file names must be in date order. With no match RAP_FilesIdxSt stays 0 and processing
         ' starts at the first file. An unrecognized extension ends the scan early, and a file whose
         ' name holds no date is passed over (here and in the end-date scan).
         For i1 = 0 To pRAP_FilesCnt - 1
@@ -369,19 +369,19 @@ Partial Public Class frm_AreaSelect
                     Exit For
                 End If
 
-                fundoFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
+                dDateFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
             Catch ex As Exception
                 Continue For
             End Try
 
-            If fundostart = fundoFile Then
-                aryTimeCnt = i1
+            If dDateSt = dDateFile Then
+                RAP_FilesIdxSt = i1
                 Exit For
             End If
         Next
 
         ' There is no Exit For here, so when several files share the end date the last one wins.
-        ' With no match RAP_FilesIdx stays 0, and if it is below aryTimeCnt the main loop does not
+        ' With no match RAP_FilesIdx stays 0, and if it is below RAP_FilesIdxSt the main loop does not
         ' run.
         RAP_FilesIdx = 0
         For i1 = 0 To pRAP_FilesCnt - 1
@@ -422,12 +422,12 @@ Partial Public Class frm_AreaSelect
                     stData_File_Name_Day = ""
                     Exit For
                 End If
-                fundoFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
+                dDateFile = CDate(stData_File_Name_Year.Trim & "/" & stData_File_Name_Month.Trim & "/" & stData_File_Name_Day.Trim & " 00:00:00")
             Catch ex As Exception
                 Continue For
             End Try
 
-            If FundoEnd = fundoFile Then
+            If dDateEd = dDateFile Then
                 RAP_FilesIdx = i1
             End If
         Next
@@ -447,7 +447,7 @@ Partial Public Class frm_AreaSelect
         DirAdd = 0
         DayCnt = 0
 
-        For i1 = aryTimeCnt To RAP_FilesIdx
+        For i1 = RAP_FilesIdxSt To RAP_FilesIdx
             ' Stop is checked before each file and after each time slot. No clears the box and
             ' continues.
             If chkStop.Checked = True Then
@@ -508,7 +508,7 @@ Partial Public Class frm_AreaSelect
                             ' behave the same way.
                             Exit For
                         End If
-                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - aryTimeCnt + 1).ToString & " )"
+                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - RAP_FilesIdxSt + 1).ToString & " )"
                         Application.DoEvents()
 
                         stReadFile = strSaveFile.Trim
@@ -522,7 +522,7 @@ Partial Public Class frm_AreaSelect
                                                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Exit For
                         End If
-                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - aryTimeCnt + 1).ToString & " )"
+                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - RAP_FilesIdxSt + 1).ToString & " )"
                         Application.DoEvents()
 
                         stReadFile = strSaveFile.Trim
@@ -535,13 +535,13 @@ Partial Public Class frm_AreaSelect
                                                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Exit For
                         End If
-                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - aryTimeCnt + 1).ToString & " )"
+                        lblMsg01.Text = "[" & gRAP_DateTime & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - RAP_FilesIdxSt + 1).ToString & " )"
                         Application.DoEvents()
 
                         stReadFile = strSaveFile.Trim
                     ElseIf pRAP_Files(i1).IndexOf(".csv") > 0 Or _
                             pRAP_Files(i1).IndexOf(".CSV") > 0 Then
-                        lblMsg01.Text = "[" & Get_File_Name(strSaveFile) & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - aryTimeCnt + 1).ToString & " )"
+                        lblMsg01.Text = "[" & Get_File_Name(strSaveFile) & "] ( " & CStr(DayCnt + 1) & " / " & (RAP_FilesIdx - RAP_FilesIdxSt + 1).ToString & " )"
                         toolLblMsg1.Text = stBuff & " 雨量データ 読み込み中．．．．"
                         Application.DoEvents()
                         stReadFile = ""
@@ -581,7 +581,7 @@ Partial Public Class frm_AreaSelect
                         ' Reached unless no bound was parsed and the output type is 0. In that
                         ' case the intermediate CSV is left in pSavePath, neither extracted nor
                         ' removed.
-                        If i1 = aryTimeCnt And JikeiretsuFilesCnt = 0 Then
+                        If i1 = RAP_FilesIdxSt And JikeiretsuFilesCnt = 0 Then
                             If pIdoSt = -9999 Then pIdoSt = gIdo_STart
                             If pIdoEd = -9999 Then pIdoEd = gIdo_STart + (gIdo_Dt * (gIdo_Cnt - 1))
                             If pKeidoSt = -9999 Then pKeidoSt = gKeido_STart
@@ -674,7 +674,7 @@ Partial Public Class frm_AreaSelect
             ' After a full loop i1 is RAP_FilesIdx + 1, so this holds only when the loop made no
             ' full pass, such as an empty range or a stop at the first file. The end bounds here
             ' come from the last grid coordinate, not from start and step.
-            If i1 = aryTimeCnt Then
+            If i1 = RAP_FilesIdxSt Then
                 If pIdoSt = -9999 Then pIdoSt = gIdo_STart
                 If pIdoEd = -9999 Then pIdoEd = gIdo_XYData(gIdo_Cnt - 1)
                 If pKeidoSt = -9999 Then pKeidoSt = gKeido_STart
