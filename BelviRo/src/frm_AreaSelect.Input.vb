@@ -304,8 +304,6 @@ Partial Public Class frm_AreaSelect
                         txtKeidoCnt.Text = clsRapFile.gKeido_Cnt.ToString().Trim()
 
                         ' 2009/09/18
-                        Dim sSt1 As String = clsRapFile.Get_File_Name_Without(pRAP_Files(0))
-
                         If pSubFileName.Trim() = "ZENVALOR" Then
                             ' This parses the name from the dialog again with the same layout as
                             ' above, and the result fills the date fields.
@@ -476,7 +474,6 @@ Partial Public Class frm_AreaSelect
                     ElseIf pSubFileName.Trim = "SW3" Then
                         pSupportFileSub_RAP = "*.SW3"
                     End If
-                    Dim pSubFileNameRAP As String = pSupportFileSub_RAP
 
 
                     'サブフォルダの取得
@@ -492,11 +489,11 @@ Partial Public Class frm_AreaSelect
 
                     '全対応データファイルのリストアップ
                     pRAP_FilesCnt = 0
-                    ' RAP_GetAllFiles appends across folders, so pRAP_FilesCnt accumulates over
+                    ' GetAllFiles appends across folders, so pRAP_FilesCnt accumulates over
                     ' the loop and was zeroed first.
                     For iLoop = 0 To pRAP_FoldersCnt - 1
 
-                        clsRapFile.GetAllFiles(pRAP_Folders(iLoop), pSubFileNameRAP, pRAP_Files, pRAP_FilesCnt)
+                        clsRapFile.GetAllFiles(pRAP_Folders(iLoop), pSupportFileSub_RAP, pRAP_Files, pRAP_FilesCnt)
                         Application.DoEvents()
                     Next
 
